@@ -168,10 +168,10 @@ Public Class EMR_MRIRequestForm
             If paramData("appdate") <> "" Then
                 objGen.ConvertToDate(paramData.Item("appdate"), dto.AppDate, "dd/MM/yyyy hh:mm:ss tt")
             End If
-            dto.ClinicalFindings = paramData.Item("clinicalfind").Replace("'", "''")
-            dto.Diagnosis = paramData.Item("diagnosis").Replace("'", "''")
+            dto.ClinicalFindings = paramData.Item("clinicalfind")
+            dto.Diagnosis = paramData.Item("diagnosis")
             dto.Implant = paramData.Item("implant")
-            dto.Other = paramData.Item("other").Replace("'", "''")
+            dto.Other = paramData.Item("other")
 
             If objInv.SaveMRIRequest(dto, MRIRoutine, MRISpecial, MRIOther) = True Then
                 Return True

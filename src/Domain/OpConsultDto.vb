@@ -1,0 +1,6 @@
+Namespace Cylaza.Mediware.CAS.Domain
+    Public Class OpConsultDto
+        Public Property OpnKey As Long
+        Public Property OtherDiagnosis As String = ""
+    End Class
+End Namespace
