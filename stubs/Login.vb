@@ -4,7 +4,7 @@ Public Class Login
     Inherits System.Web.UI.Page
     Implements System.Web.SessionState.IRequiresSessionState
 
-    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
         If Request.Form("UserId") <> "" Then
             Session("UserId") = Request.Form("UserId")
             Response.Redirect(Request.QueryString("ReturnUrl"))

@@ -65,6 +65,21 @@ Public Class MRIRequestFormTests
     End Sub
 
     <Fact>
+    Public Sub PrintsTheSavedRequest()
+        Dim sUrl As String = Site & "/EMR/PrintPreview.aspx?Page=MRIREQUESTFORM&PT_NO=" & PtNo & "&DoCode=D1&Popup=Y&VisitNo=V1&OPIP=O"
+        Open()
+        Assert.Contains("There is nothing to print.", Client.GetStringAsync(sUrl).Result)
+        Save("15/12/2026 02:30:00 PM", "O'Brien", "Y", """R01""", "", """O02""")
+        Dim html As String = Client.GetStringAsync(sUrl).Result
+        Assert.Contains("<tr><th>Routine Studies</th><td>MRI Brain" & vbLf & "</td></tr>", html)
+        Assert.Contains("<tr><th>Others</th><td>MRI with Contrast" & vbLf & "</td></tr>", html)
+        Assert.Contains("<td>O&#39;Brien</td>", html)
+        Assert.Contains("<td>15/12/2026 02:30:00 PM</td>", html)
+        Assert.Contains("onload='window.print();'", html)
+        Assert.Equal(html.IndexOf("<table>"), html.LastIndexOf("<table>"))
+    End Sub
+
+    <Fact>
     Public Sub TheScriptsThePageNamesAreServed()
         Dim html As String = Open()
         For Each sPath As String In Text.RegularExpressions.Regex.Matches(html, "(?:src|href)=""\.\.(/[^""]+)""").Cast(Of Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value)
