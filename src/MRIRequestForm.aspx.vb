@@ -94,9 +94,9 @@ Public Class EMR_MRIRequestForm
                             sb.Append("? ")
                         End If
                         If Not IsDBNull(dr.Item("ICC_ORGICDCODE")) Then
-                            sb.Append(dr.Item("ICC_ORGICDCODE") & " - " & dr.Item("ICD_DESC") & " </div>")
+                            sb.AppendLine(dr.Item("ICC_ORGICDCODE") & " - " & dr.Item("ICD_DESC"))
                         Else
-                            sb.Append(dr.Item("ICD_CODE") & " - " & dr.Item("ICD_DESC") & " </div>")
+                            sb.AppendLine(dr.Item("ICD_CODE") & " - " & dr.Item("ICD_DESC"))
                         End If
                     Next
                     sb.AppendLine(objOPConsult.OtherDiagnosis)

@@ -39,7 +39,7 @@ Public Class MRIRequestFormTests
         Dim html As String = Open()
         Assert.Contains("$('#txtDate').val('" & Date.Today.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture) & "')", html)
         Assert.Contains(">Headache for a week" & Environment.NewLine & "No trauma" & Environment.NewLine & "</textarea>", html)
-        Assert.Contains(">? R51.9 - Headache &lt;/div&gt;G43 - Migraine &lt;/div&gt;Tension headache" & Environment.NewLine & "</textarea>", html)
+        Assert.Contains(">? R51.9 - Headache" & Environment.NewLine & "G43 - Migraine" & Environment.NewLine & "Tension headache" & Environment.NewLine & "</textarea>", html)
         Assert.Contains("<table id='tblMRI_R'", html)
         Assert.Contains("data-mricode='S01' >", html)
         Assert.Contains("data-mricode='O01' disabled='disabled'>", html)
