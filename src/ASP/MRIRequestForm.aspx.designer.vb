@@ -29,8 +29,7 @@ Public Class emr_mrirequestform_aspx
 
     Protected Overrides ReadOnly Property SupportAutoEvents As Boolean
         Get
-            Dim result As Boolean = False
-            Return result
+            Return False
         End Get
     End Property
 
@@ -455,8 +454,7 @@ Public Class emr_mrirequestform_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Overrides Function GetTypeHashCode() As Integer
-        Dim result As Integer = -992094438
-        Return result
+        Return -992094438
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
